@@ -29,19 +29,19 @@ Public Class CreateTable
 
     Public Property WorkDayNo() As Integer
         Get
-            Return intWorkDayNo
+            Return intWorkDay
         End Get
         Set(ByVal Value As Integer)
-            intWorkDayNo = Value
+            intWorkDay = Value
         End Set
     End Property
 
     Public Property DayLecNo() As Integer
         Get
-            Return intLectureNo
+            Return intDayLectureNum
         End Get
         Set(ByVal Value As Integer)
-            intLectureNo = Value
+            intDayLectureNum = Value
         End Set
     End Property
 
@@ -247,7 +247,7 @@ Public Class CreateTable
         Next
         For intI = 1 To intWorkDay
             For intJ = 1 To intDayLectureNum
-                If intFirstTable(intI, intJ) <> 0 Then
+                If intFirstTable(intI, intJ) > 0 Then
                     intFirstTable(intI, intJ) = GetNewLecNo(intFirstTable(intI, intJ))
                 End If
             Next
@@ -458,6 +458,7 @@ Public Class CreateTable
         Dim intTempLectureID As Integer
         For intJ = 1 To intDayLectureNum
             For intI = 1 To intWorkDay
+                If TempTable(intI, intJ) = -1 Then Continue For
                 intTempLectureID = intLectureID(intNewLecture(TempTable(intI, intJ), 2))
                 strTemp = "Insert Into TeacherOccupy (TeacherID,TimeNumber,Occupied) "
                 ' Stores the slot as day * 100 + period, for example 203 for day 2, period 3,

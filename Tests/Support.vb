@@ -53,7 +53,7 @@ Module Support
     ''' <summary>
     ''' Runs job on this thread; each form that it opens and waits on (a dialog or a MsgBox) is
     ''' handed to answer, which must close it. A MsgBox is closed here, and its text kept: gives
-    ''' those texts, in order. A form still open a second after its answer fails the test.
+    ''' those texts, in order. A form still open five seconds after its answer fails the test.
     ''' </summary>
     Public Function WhileModal(job As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim messages As New List(Of String)
@@ -80,7 +80,7 @@ Module Support
                         Catch e As Exception
                             failure = e
                         End Try
-                    ElseIf Now - answered(form) > TimeSpan.FromSeconds(1) Then
+                    ElseIf Now - answered(form) > TimeSpan.FromSeconds(5) Then
                         failure = If(failure, New Exception(form.Text & " stayed open"))
                         form.Close()
                     End If

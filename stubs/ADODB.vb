@@ -48,8 +48,9 @@ Public Class Recordset
     ''' <summary>A column of the current row, by position or by name.</summary>
     Public ReadOnly Property Fields(ByVal index As Object) As Field
         Get
-            If TypeOf index Is String Then
-                index = Names.FindIndex(Function(name) String.Equals(name, index, StringComparison.OrdinalIgnoreCase))
+            Dim column As String = TryCast(index, String)
+            If column IsNot Nothing Then
+                index = Names.FindIndex(Function(name) String.Equals(name, column, StringComparison.OrdinalIgnoreCase))
             End If
             Return New Field With {.Value = Rows(position)(index)}
         End Get

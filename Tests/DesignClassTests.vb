@@ -33,13 +33,6 @@ Public Class SelectClassTests
 End Class
 
 Public Class TextProTests
-    Private Function OnAForm(box As Control) As Form
-        Dim form As New Form
-        form.Controls.Add(box)
-        form.Show()
-        Return form
-    End Function
-
     <Fact>
     Public Sub NumberFormatTurnsOnTheDigitOnlyStyle()
         Dim box As New TextPro
@@ -120,9 +113,7 @@ Public Class NumericLinkTests
     <Fact>
     Public Sub TakesTheDialogsValueOnAClickAndADigitKeyWithinTheMaximum()
         Dim link As New NumericLink With {.Text = "3", .intMaxnumber = 4}
-        Using form As New Form
-            form.Controls.Add(link)
-            form.Show()
+        Using form = OnAForm(link)
             WhileModal(Sub() Click(link),
                        Sub(dialog)
                            Assert.Equal("3", Find(Of myNumericUpDown)(dialog, "NumericUpDown1").Text)

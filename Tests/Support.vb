@@ -113,6 +113,13 @@ Module Support
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Shows control on a form of its own, as a caller places it.</summary>
+    Public Function OnAForm(control As Control) As Form
+        OnAForm = New Form
+        OnAForm.Controls.Add(control)
+        OnAForm.Show()
+    End Function
+
     Public Function Find(Of T As Control)(parent As Control, name As String) As T
         Return parent.Controls.Find(name, True).Single()
     End Function

@@ -3,6 +3,7 @@ Imports DesignClass
 Public Class SelectClassTests
     Private Sub MakeClasses()
         MakeDatabase("ClassTable 3 一班 一楼", "ClassTable 5 二班 二楼")
+        Query("Update ClassTable set TipsForClass=NULL where ClassID=@p0", 3)
     End Sub
 
     <Fact>
@@ -23,12 +24,16 @@ Public Class SelectClassTests
     End Sub
 
     <Fact>
-    Public Sub CancelKeepsTheSeededID()
+    Public Sub CancelAndConfirmWithNoClassKeepTheSeededID()
         MakeClasses()
         Dim dialog As New SelectClass("9")
         WhileModal(Sub() dialog.ShowDialog(), Sub(form) Click(Find(Of LinkLabel)(form, "LinkLabel2")))
         Assert.Equal("9", dialog.intReturnValue)
         Assert.Null(dialog.intReturnName)
+        MakeDatabase()
+        dialog = New SelectClass("9")
+        WhileModal(Sub() dialog.ShowDialog(), Sub(form) Click(Find(Of LinkLabel)(form, "LinkLabel1")))
+        Assert.Equal("9", dialog.intReturnValue)
     End Sub
 End Class
 

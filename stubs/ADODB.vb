@@ -28,6 +28,10 @@ Public Class Connection
         End Using
         Return rs
     End Function
+
+    Public Sub Close()
+        db.Close()
+    End Sub
 End Class
 
 Public Class Recordset
@@ -43,6 +47,10 @@ Public Class Recordset
 
     Public Sub MoveNext()
         position += 1
+    End Sub
+
+    Public Sub Close()
+        Rows.Clear()
     End Sub
 
     ''' <summary>A column of the current row, by position or by name.</summary>

@@ -45,6 +45,7 @@ Public Class SelectClass
         mdbConnection.ConnectionString = strConnection
         mdbConnection.Open()
         Call InitComboBox()
+        mdbConnection.Close()
     End Sub
 
     Private Sub InitComboBox()
@@ -55,10 +56,11 @@ Public Class SelectClass
             ClassItem = New ComboBoxitems
             ClassItem.Class_ID = rs_Lecture.Fields(0).Value
             ClassItem.Class_Name = rs_Lecture.Fields(1).Value
-            ClassItem.Class_Info = rs_Lecture.Fields(2).Value
+            ClassItem.Class_Info = rs_Lecture.Fields(2).Value & ""
             ComboBox1.Items.Add(ClassItem)
             rs_Lecture.MoveNext()
         Loop
+        rs_Lecture.Close()
         rs_Lecture = Nothing
         ' Preselect the first class so the confirm link starts with an item. With an empty table
         ' nothing is selected.
@@ -70,10 +72,13 @@ Public Class SelectClass
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim ClassItem As New ComboBoxitems
         ClassItem = ComboBox1.SelectedItem
-        ' Only this path fills the name and info fields. Cancel leaves them as they were.
-        intReturnValue = ClassItem.Class_ID
-        intReturnName = ClassItem.Class_Name
-        intReturnInfo = ClassItem.Class_Info
+        ' Only this path fills the name and info fields. Cancel, or an empty class table, leaves
+        ' them as they were.
+        If ClassItem IsNot Nothing Then
+            intReturnValue = ClassItem.Class_ID
+            intReturnName = ClassItem.Class_Name
+            intReturnInfo = ClassItem.Class_Info
+        End If
         Me.Close()
     End Sub
 

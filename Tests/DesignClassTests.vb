@@ -57,6 +57,10 @@ Public Class TextProTests
             Click(calendar)
             Assert.Equal(calendar.SelectionStart, CDate(box.Text))
             Assert.False(calendar.Visible)
+            box.Text = ""
+            Click(box)
+            Assert.True(calendar.Visible)
+            Assert.Equal(Today, calendar.SelectionStart.Date)
         End Using
     End Sub
 

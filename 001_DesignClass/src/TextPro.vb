@@ -43,6 +43,9 @@ Public Class TextPro
                     Me.NumberOnly = True
                 Case FormStyle.DateTime
                     StyleSelection = 2
+                Case Else
+                    StyleSelection = 0
+                    Me.NumberOnly = False
             End Select
         End Set
     End Property
@@ -94,7 +97,7 @@ Public Class TextPro
     Public Sub New()
         MyBase.New()
         m_pen = System.Drawing.Pens.Black
-        m_style = BorderStyle
+        m_style = MyBase.BorderStyle
         m_color(0) = Drawing.Color.Black
         m_color(1) = Drawing.Color.Blue
         m_color(2) = Drawing.Color.Red
@@ -126,8 +129,9 @@ Public Class TextPro
     End Property
     Protected Overrides Sub OnBorderStyleChanged(ByVal [e] As System.EventArgs)
         If m_style <> TextProStyle.FlatLine Then
-            m_style = BorderStyle
+            m_style = MyBase.BorderStyle
         End If
+        MyBase.OnBorderStyleChanged(e)
     End Sub
     Private Sub DrawLine()
         Dim newGraphics As Drawing.Graphics
@@ -186,7 +190,7 @@ Public Class TextPro
             ' box's own bounds.
             Me.Parent.Controls.Add(myMonthCalendar)
             '有值之后不按空格键
-            If (Me.Text.Substring(1, 1) <> "y") Then
+            If (Me.Text.Length > 1 AndAlso Me.Text.Substring(1, 1) <> "y") Then
                 myMonthCalendar.SelectionStart = Me.Text
                 myMonthCalendar.SelectionEnd = Me.Text
             Else

@@ -150,12 +150,15 @@ Public Class SmallControlTests
     <Fact>
     Public Sub MyNumericUpDownHoldsTypedTextToItsRange()
         Dim upDown As New myNumericUpDown With {.Maximum = 20, .Minimum = 2}
+        Dim told As String = Nothing
+        AddHandler upDown.TextChanged, Sub() told = upDown.Text
         upDown.Text = "25"
         Assert.Equal("20", upDown.Text)
         upDown.Text = "1"
         Assert.Equal("2", upDown.Text)
         upDown.Text = "abc"
         Assert.Equal("2", upDown.Text)
+        Assert.Equal("2", told)
     End Sub
 
     <Fact>

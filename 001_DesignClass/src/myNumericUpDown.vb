@@ -16,6 +16,7 @@ Public Class myNumericUpDown
         Else
             Text = CType(Minimum, String)
         End If
+        MyBase.OnTextChanged(e)
     End Sub
 
     Protected Overrides Sub OnHandleCreated(ByVal e As System.EventArgs)

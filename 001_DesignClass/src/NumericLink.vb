@@ -49,12 +49,12 @@ Public Class NumericLink
         If (e.KeyData = Keys.Enter) Or (e.KeyData = Keys.Space) Then
             OnClick(Nothing)
         ElseIf e.KeyData >= 48 And e.KeyData <= 57 Then
-            If (e.KeyData - 48) <= intMaxNo Then
+            If (e.KeyData - 48) <= intMaxNo And (e.KeyData - 48) >= intMinNo Then
                 Text = System.Convert.ToString(e.KeyData - 48)
                 SendKeys.Send(Chr(9))
             End If
         ElseIf e.KeyData >= 96 And e.KeyData <= 105 Then
-            If (e.KeyData - 96) <= intMaxNo Then
+            If (e.KeyData - 96) <= intMaxNo And (e.KeyData - 96) >= intMinNo Then
                 Text = System.Convert.ToString(e.KeyData - 96)
                 SendKeys.Send(Chr(9))
             End If

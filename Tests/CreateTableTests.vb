@@ -83,9 +83,11 @@ Public Class CreateTableTests
     End Sub
 
     <Fact>
-    Public Sub TwoPeriodLecturesFillTwoPeriodsOfADayAndDayLecNoGivesTheRows()
+    Public Sub TwoPeriodLecturesFillTwoFreePeriodsOfADayAndDayLecNoGivesTheRows()
         Generate(1, 6, {2, 2}, {2, 2}, {2, 1}, Nothing)
         Assert.Equal({"语文", "语文", "语文", "语文", "数学", "数学"}, Written())
+        Generate(1, 4, {1, 1, 1}, {1, 1, 1}, {2, 1, 1}, Nothing, "LectureTable 12 102 1")
+        Assert.Equal({"英语", "数学", "语文", "语文"}, Written())
     End Sub
 
     <Fact>

@@ -76,6 +76,7 @@ Public Class CreateTable
         InitialLectureTable()
         OrderLecture(intLecture)
         Call CreateTable(intFirstTable, 1, 1)
+        mdbConnection.Close()
     End Sub
 
     ''' <summary>
@@ -270,7 +271,7 @@ Public Class CreateTable
 
     ''' <summary>
     ''' Arrays are reference types, so these writes change the caller's table directly. A
-    ''' multi-period lecture fills intLectureLength consecutive periods of the same day.
+    ''' multi-period lecture fills intLectureLength consecutive free periods of the same day.
     ''' </summary>
     Private Sub DealWithTableConition(ByVal Temptable(,) As Integer, ByVal intI As Integer, ByVal intJ As Integer, ByVal intK As Integer, ByVal intLectureLength As Integer)
         Dim intM As Integer
@@ -312,7 +313,7 @@ Public Class CreateTable
             Exit Function
         End If
         For intN = intJ To intJ + intLectureLength - 1
-            If DealWithLectureTableCellCondition(intI, intN, intK) = False Then
+            If DealWithLectureTableCellCondition(intI, intN, intK) = False Or TempTable(intI, intN) <> 0 Then
                 Flag = False
                 Exit Function
             End If
@@ -502,7 +503,7 @@ Public Class CreateTable
             TempString = "上一个条件是直接通过教师的需求来安排课程"
         End If
         Temp = mdbConnection.Execute("Select LectureName from Lecture where LectureID=" & intLectureID(intK))
-        MinorityReport = WeekDayReturn(intM) & "的第" & intN & "节课,曾经被上一个条件设定过." & vbCrLf
+        MinorityReport &= WeekDayReturn(intM) & "的第" & intN & "节课,曾经被上一个条件设定过." & vbCrLf
         MinorityReport &= TempString & vbCrLf
         MinorityReport = MinorityReport + "该时段被设定为必须上 :" + Temp.Fields(0).Value + vbCrLf
         Temp = Nothing

@@ -67,6 +67,7 @@ Public Class MainForm
             End If
             lectures.MoveNext()
         Loop
+        database.Close()
         Dim table(7, 14) As Integer
         Dim maker As New FunctionClass.CreateTable(table, weekly, dayMost, names, ids, lengths)
         maker.ClassID = chooser.intReturnValue

@@ -10,7 +10,7 @@ Public Class ControledTextBoxI
         ' Reading Handle here creates the window early. The value read at index -16 gets 8192 ORed
         ' in and is written back.
         lStyle = GetWindowLong(Handle.ToInt32, -16)
-        lStyle = SetWindowLong(Handle.ToInt32, -16, lStyle Or 8192)
+        SetWindowLong(Handle.ToInt32, -16, lStyle Or 8192)
 
     End Sub
 
@@ -18,7 +18,7 @@ Public Class ControledTextBoxI
 
         ' Enter moves to the next control by sending Tab.
         If e.KeyValue = Keys.Enter Then
-            SendKeys.Send(Chr(9))
+            SendKeys.Send(vbTab)
         End If
     End Sub
 

@@ -32,31 +32,31 @@ Public Class NumericLink
     End Function
     Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
         Dim InitialValue As Integer
-        Dim bb As SetTheNumber
+        Dim NumberDialog As SetTheNumber
         ' The current Text becomes the dialog's starting value, passed along with the maximum and
         ' minimum.
         InitialValue = CInt(Text)
-        bb = New SetTheNumber(InitialValue, intMaxnumber, intMinnumber)
-        bb.ShowInTaskbar = False
-        bb.ShowDialog(Me)
-        Text = CStr(bb.intReturnValue())
+        NumberDialog = New SetTheNumber(InitialValue, intMaxnumber, intMinnumber)
+        NumberDialog.ShowInTaskbar = False
+        NumberDialog.ShowDialog(Me)
+        Text = CStr(NumberDialog.intReturnValue())
         ' Sending Tab moves focus to the next control once a value is picked.
-        System.Windows.Forms.SendKeys.Send(Chr(9))
-        bb.Dispose()
+        System.Windows.Forms.SendKeys.Send(vbTab)
+        NumberDialog.Dispose()
     End Sub
 
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         If (e.KeyData = Keys.Enter) Or (e.KeyData = Keys.Space) Then
             OnClick(Nothing)
-        ElseIf e.KeyData >= 48 And e.KeyData <= 57 Then
-            If (e.KeyData - 48) <= intMaxNo And (e.KeyData - 48) >= intMinNo Then
-                Text = System.Convert.ToString(e.KeyData - 48)
-                SendKeys.Send(Chr(9))
+        ElseIf e.KeyData >= Keys.D0 And e.KeyData <= Keys.D9 Then
+            If (e.KeyData - Keys.D0) <= intMaxNo And (e.KeyData - Keys.D0) >= intMinNo Then
+                Text = System.Convert.ToString(e.KeyData - Keys.D0)
+                SendKeys.Send(vbTab)
             End If
-        ElseIf e.KeyData >= 96 And e.KeyData <= 105 Then
-            If (e.KeyData - 96) <= intMaxNo And (e.KeyData - 96) >= intMinNo Then
-                Text = System.Convert.ToString(e.KeyData - 96)
-                SendKeys.Send(Chr(9))
+        ElseIf e.KeyData >= Keys.NumPad0 And e.KeyData <= Keys.NumPad9 Then
+            If (e.KeyData - Keys.NumPad0) <= intMaxNo And (e.KeyData - Keys.NumPad0) >= intMinNo Then
+                Text = System.Convert.ToString(e.KeyData - Keys.NumPad0)
+                SendKeys.Send(vbTab)
             End If
         End If
     End Sub

@@ -39,12 +39,12 @@ Public Class TextPro
             FormatStyle = Value
             Select Case FormatStyle
                 Case FormStyle.Number
-                    StyleSelection = 1
+                    StyleSelection = FormStyle.Number
                     Me.NumberOnly = True
                 Case FormStyle.DateTime
-                    StyleSelection = 2
+                    StyleSelection = FormStyle.DateTime
                 Case Else
-                    StyleSelection = 0
+                    StyleSelection = FormStyle.None
                     Me.NumberOnly = False
             End Select
         End Set
@@ -127,7 +127,7 @@ Public Class TextPro
             End If
         End Set
     End Property
-    Protected Overrides Sub OnBorderStyleChanged(ByVal [e] As System.EventArgs)
+    Protected Overrides Sub OnBorderStyleChanged(ByVal e As System.EventArgs)
         If m_style <> TextProStyle.FlatLine Then
             m_style = MyBase.BorderStyle
         End If
@@ -153,7 +153,7 @@ Public Class TextPro
 
 #Region "用于控制颜色与格式，请不要修改"
     ''' <summary>
-    ''' 0 is plain, 1 is digits only, 2 is a date field; only 2 changes click and key handling.
+    ''' Holds Format's FormStyle value; only DateTime changes click and key handling.
     ''' </summary>
     Dim StyleSelection As Integer = 0
 #End Region
@@ -180,7 +180,7 @@ Public Class TextPro
 #Region "双击时选择  2009-11-30"
     Private Sub TextPro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
         '唉   为了不让这些事件冲突 ，只好用这种烦琐的事情啦
-        If (Me.StyleSelection <> 2) Then
+        If (Me.StyleSelection <> FormStyle.DateTime) Then
             '将全部选中
             Me.SelectionStart = 0
             Me.SelectionLength = Text.Length
@@ -209,8 +209,7 @@ Public Class TextPro
     Private Sub TextPro_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' One key stroke reaches all three key handlers, so the click logic may run several times
         ' and must stay repeatable.
-        If Me.StyleSelection = 2 And e.KeyCode <> 9 Then
-            '9为TAB
+        If Me.StyleSelection = FormStyle.DateTime And e.KeyCode <> Keys.Tab Then
             '屏蔽掉所有的键盘输入
             e.Handled = True
             TextPro_Click(Nothing, Nothing)
@@ -218,7 +217,7 @@ Public Class TextPro
     End Sub
 
     Private Sub TextPro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        If Me.StyleSelection = 2 Then
+        If Me.StyleSelection = FormStyle.DateTime Then
             '屏蔽掉所有的键盘输入
             e.Handled = True
             TextPro_Click(Nothing, Nothing)
@@ -226,7 +225,7 @@ Public Class TextPro
     End Sub
 
     Private Sub TextPro_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
-        If Me.StyleSelection = 2 And e.KeyCode <> 9 Then
+        If Me.StyleSelection = FormStyle.DateTime And e.KeyCode <> Keys.Tab Then
             '屏蔽掉所有的键盘输入
             e.Handled = True
             TextPro_Click(Nothing, Nothing)

@@ -56,7 +56,7 @@ Public Class LectureItems
     Public Property TeacherID() As String
         Get
             'set the membership's ID
-            Return CStr(TeaID)
+            Return TeaID
         End Get
         Set(ByVal Value As String)
             TeaID = Value

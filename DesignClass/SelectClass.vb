@@ -14,7 +14,7 @@ Public Class SelectClass
     End Sub
 
     Private mdbConnection As New ADODB.Connection
-    Private rs_Lecture As New ADODB.Recordset
+    Private rs_Class As ADODB.Recordset
     ''' <summary>
     ''' Holds the chosen ClassID. The second constructor seeds it, and it keeps that value when the
     ''' dialog is cancelled.
@@ -51,17 +51,17 @@ Public Class SelectClass
     Private Sub InitComboBox()
         Dim ClassItem As ComboBoxitems
         ' Columns are read by position, so the select list must stay in the order ID, name, tips.
-        rs_Lecture = mdbConnection.Execute("Select ClassID,ClassName,TipsForClass from ClassTable")
-        Do Until rs_Lecture.EOF
+        rs_Class = mdbConnection.Execute("Select ClassID,ClassName,TipsForClass from ClassTable")
+        Do Until rs_Class.EOF
             ClassItem = New ComboBoxitems
-            ClassItem.Class_ID = rs_Lecture.Fields(0).Value
-            ClassItem.Class_Name = rs_Lecture.Fields(1).Value
-            ClassItem.Class_Info = rs_Lecture.Fields(2).Value & ""
+            ClassItem.Class_ID = rs_Class.Fields(0).Value
+            ClassItem.Class_Name = rs_Class.Fields(1).Value
+            ClassItem.Class_Info = rs_Class.Fields(2).Value & ""
             ComboBox1.Items.Add(ClassItem)
-            rs_Lecture.MoveNext()
+            rs_Class.MoveNext()
         Loop
-        rs_Lecture.Close()
-        rs_Lecture = Nothing
+        rs_Class.Close()
+        rs_Class = Nothing
         ' Preselect the first class so the confirm link starts with an item. With an empty table
         ' nothing is selected.
         If ComboBox1.Items.Count > 0 Then
@@ -70,7 +70,7 @@ Public Class SelectClass
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Dim ClassItem As New ComboBoxitems
+        Dim ClassItem As ComboBoxitems
         ClassItem = ComboBox1.SelectedItem
         ' Only this path fills the name and info fields. Cancel, or an empty class table, leaves
         ' them as they were.

@@ -6,7 +6,7 @@ Public Class WeekDay
     Public Overrides Function ToString() As String
         ToString = strWeekDay
     End Function
-    Private intWeekDay As String
+    Private intWeekDay As Integer
     Public Property GetString() As String
         Get
             GetString = strWeekDay
@@ -29,7 +29,7 @@ Public Class WeekDay
                 Case "7"
                     strWeekDay = "星期日"
             End Select
-            ' The value passes through Integer into a String field, so text that is not a number
+            ' GetValue takes the value as an Integer, so text that is not a number
             ' throws here.
             GetValue = Value
         End Set

@@ -121,7 +121,7 @@ Public Class TextPro
         Set(ByVal Value As TextProStyle)
             m_style = Value
             If m_style = TextProStyle.FlatLine Then
-                MyBase.BorderStyle = BorderStyle.None
+                MyBase.BorderStyle = System.Windows.Forms.BorderStyle.None
             Else
                 MyBase.BorderStyle = m_style
             End If

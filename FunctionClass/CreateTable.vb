@@ -4,8 +4,6 @@ Imports Consts_Variables.Consts
 
 Public Class CreateTable
     Dim intFirstTable(7, 14) As Integer
-    Dim intWorkDayNo As Integer
-    Dim intLectureNo As Integer
     Dim intLecture(100) As Integer
     Dim intLectureLength(100) As Integer
     Dim intNewLecture(100, 2) As Integer
@@ -45,7 +43,7 @@ Public Class CreateTable
         End Set
     End Property
 
-    Dim strTableNumber As Int64
+    Dim lngStepNumber As Int64
     Dim intLectureID(100) As Integer
     Dim MinorityReport As String
     Public Sub New(ByVal InitialedTable As Integer(,), ByVal intLecture As Integer(), _
@@ -86,13 +84,13 @@ Public Class CreateTable
     ''' classes' TeacherOccupy bookings.
     ''' </summary>
     Private Sub InitialLectureTable()
-        Dim intWorkdayID, intLectureNo, intLectureID As Integer
+        Dim intWorkdayID, intLectureNo, intLectureIndex As Integer
         Dim strSQLStatement As String
-        For intLectureID = 1 To UBound(intLecture)
+        For intLectureIndex = 1 To UBound(intLecture)
             strSQLStatement = "Select c.LectureID,b.TimeNumber,b.Condition from Teacher a,StatusTeacherCondition b,Lecture c,TeacherClass d where"
             strSQLStatement &= " a.Teacher_Status=b.StatusID and a.TeacherID=c.TeacherID and"
             strSQLStatement &= " a.TeacherID=d.TeacherID and d.ClassID=" & ClassIDLiteral() & " and c.LectureID=" & _
-            Me.intLectureID(intLectureID)
+            Me.intLectureID(intLectureIndex)
             rs_Lecture = mdbConnection.Execute(strSQLStatement)
             Do While rs_Lecture.EOF = False
                 ' TimeNumber packs day * 100 + period, so 305 is day 3, period 5.
@@ -101,15 +99,15 @@ Public Class CreateTable
                 intLectureNo = rs_Lecture.Fields("TimeNumber").Value Mod 100
 
                 If rs_Lecture.Fields("Condition").Value = "要求一定要上" Then       '课程必须在此一时间上课
-                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = 1
-                    intFirstTable(intWorkdayID, intLectureNo) = intLectureID
+                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = 1
+                    intFirstTable(intWorkdayID, intLectureNo) = intLectureIndex
                 Else                                                                   '课程不能在此时间上课
-                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = -1
+                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = -1
                 End If
                 rs_Lecture.MoveNext()
             Loop
             rs_Lecture = mdbConnection.Execute("Select a.LectureID,b.TimeNumber,b.DetailCondition from Lecture a,TeacherCondition b where ClassID=" & _
-                ClassIDLiteral() & " and a.LectureID=" & Me.intLectureID(intLectureID) & " and a.TeacherID=b.TeacherID")
+                ClassIDLiteral() & " and a.LectureID=" & Me.intLectureID(intLectureIndex) & " and a.TeacherID=b.TeacherID")
             Do While rs_Lecture.EOF = False                                         '一个老师交待必须的上课条件
                 intWorkdayID = rs_Lecture.Fields(1).Value \ 100
                 intLectureNo = rs_Lecture.Fields(1).Value Mod 100
@@ -119,17 +117,17 @@ Public Class CreateTable
                     WriteMinorityReport(1, intWorkdayID, intLectureNo, intFirstTable(intWorkdayID, intLectureNo))
                 End If
                 If rs_Lecture.Fields(2).Value = "要求一定要上" Then       '课程必须在此一时间上课
-                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = 1
-                    intFirstTable(intWorkdayID, intLectureNo) = intLectureID
+                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = 1
+                    intFirstTable(intWorkdayID, intLectureNo) = intLectureIndex
                 Else                                                                   '课程不能在此时间上课
-                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = -1
+                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = -1
                 End If
                 rs_Lecture.MoveNext()
             Loop
             rs_Lecture = Nothing
             ' Existing LectureTable rows override both teacher condition steps. Any value other
             ' than 1 or -1 resets the cell to open.
-            rs_Lecture = mdbConnection.Execute("Select * from LectureTable where LectureID=" & Me.intLectureID(intLectureID))     '上课时间有冲突的直接设为“不能上”
+            rs_Lecture = mdbConnection.Execute("Select * from LectureTable where LectureID=" & Me.intLectureID(intLectureIndex))     '上课时间有冲突的直接设为“不能上”
             Do While rs_Lecture.EOF = False
                 intWorkdayID = rs_Lecture.Fields("TimeNumber").Value \ 100
                 intLectureNo = rs_Lecture.Fields("TimeNumber").Value Mod 100
@@ -137,12 +135,12 @@ Public Class CreateTable
                     WriteMinorityReport(2, intWorkdayID, intLectureNo, intFirstTable(intWorkdayID, intLectureNo))
                 End If
                 If rs_Lecture.Fields("LectureStatus").Value = -1 Or rs_Lecture.Fields("LectureStatus").Value = 1 Then
-                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = rs_Lecture.Fields("LectureStatus").Value
+                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = rs_Lecture.Fields("LectureStatus").Value
                     If rs_Lecture.Fields("LectureStatus").Value = 1 Then
-                        intFirstTable(intWorkdayID, intLectureNo) = intLectureID
+                        intFirstTable(intWorkdayID, intLectureNo) = intLectureIndex
                     End If
                 Else
-                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = 0
+                    intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = 0
                 End If
                 rs_Lecture.MoveNext()
             Loop
@@ -159,9 +157,9 @@ Public Class CreateTable
             If rs_Lecture.Fields("Occupied").Value = 1 Then
                 ' Maps a database LectureID back to its array index. Index 0 is never checked, and
                 ' only the first match is marked.
-                For intLectureID = 1 To 100
-                    If Me.intLectureID(intLectureID) = rs_Lecture.Fields("LectureID").Value Then
-                        intLectureTableStatus(intWorkdayID, intLectureNo, intLectureID) = -1
+                For intLectureIndex = 1 To 100
+                    If Me.intLectureID(intLectureIndex) = rs_Lecture.Fields("LectureID").Value Then
+                        intLectureTableStatus(intWorkdayID, intLectureNo, intLectureIndex) = -1
                         Exit For
                     End If
                 Next
@@ -175,10 +173,10 @@ Public Class CreateTable
     ''' <summary>
     ''' Visits cells day by day within a period. Once intI passes the last day, it wraps to day 1 of
     ''' the next period. Only the first complete table is shown and saved, because
-    ''' intCreateTableNumber stops all further work once it reaches 1.
+    ''' intCreateTableNumber stops all further work once it reaches CreatedTableNumber (1).
     ''' </summary>
     Private Sub CreateTable(ByVal TempTable, ByVal intI, ByVal intJ)
-        If intCreateTableNumber < 1 Then
+        If intCreateTableNumber < CreatedTableNumber Then
             If intI = intWorkDay + 1 And intJ = intDayLectureNum Then
                 intCreateTableNumber += 1
                 DisplayTable(TempTable)
@@ -188,7 +186,7 @@ Public Class CreateTable
                 intJ += 1
                 intI = 1
             End If
-            strTableNumber += 1
+            lngStepNumber += 1
             '--------------------------如果已经有课的上，直接找下一个课--------------------------------
             If TempTable(intI, intJ) = -1 Then             '上课情况已经定死，我们转到下一节课
                 CreateTable(TempTable, intI + 1, intJ)
@@ -206,7 +204,7 @@ Public Class CreateTable
             End If
             ' When the search reaches the last cell without completing, the partial table is still
             ' saved and the user is told that the conditions are too strict.
-            If intCreateTableNumber < 1 Then
+            If intCreateTableNumber < CreatedTableNumber Then
                 If intI = intWorkDay And intJ = intDayLectureNum Then
                     intCreateTableNumber += 1
                     DisplayTable(TempTable)
@@ -224,11 +222,11 @@ Public Class CreateTable
     ''' indexed by sorted position, while intDayLectureNumber, strLectureName and intLectureID stay
     ''' in original order and are reached through intNewLecture(k, 2).
     ''' </summary>
-    Private Sub OrderLecture(ByVal temptable() As Integer)
-        Dim intI, intJ, intK, intM, intN As Integer
+    Private Sub OrderLecture(ByVal intWeekCount() As Integer)
+        Dim intI, intJ, intK As Integer
         Dim intX, intY As Integer
         For intI = 1 To UBound(intLecture)
-            intNewLecture(intI, 1) = temptable(intI)
+            intNewLecture(intI, 1) = intWeekCount(intI)
             intNewLecture(intI, 2) = intI
         Next
         For intI = 1 To UBound(intLecture) - 1
@@ -291,7 +289,6 @@ Public Class CreateTable
     End Sub
 
     Private Function CheckCondition(ByVal temptable(,) As Integer, ByVal intI As Integer, ByVal intJ As Integer, ByVal intK As Integer) As Boolean
-        Dim intL, intM, intX As Integer
         Dim Flag As Boolean = True
         If DealWithLectureTableCellCondition(intI, intJ, intK) = False Then 'Flag为假，表示此课不宜上此一时段
             Flag = False
@@ -415,30 +412,30 @@ Public Class CreateTable
     Private Sub DisplayTable(ByVal TempTable(,) As Integer)
         Dim strClassName As String
         Dim intI, intJ As Integer
-        Dim strTeacherName, SubString As String
-        Dim bytName() As Byte
+        Dim strCellText, strHtml As String
+        Dim bytHtml() As Byte
         Dim objStream As FileStream
         rs_Lecture = mdbConnection.Execute("Select ClassName from ClassTable where ClassID=" & ClassIDLiteral())
         strClassName = rs_Lecture.Fields("ClassName").Value
         rs_Lecture = Nothing
-        SubString = "<table border=1><tr align=center><td colSpan=" & intWorkDay & " bgcolor=""#0080C0""><font color=white>" & strClassName & "课程表</font></td></tr>"              '表的第一行表现为该课程表是关于哪一个班级
+        strHtml = "<table border=1><tr align=center><td colSpan=" & intWorkDay & " bgcolor=""#0080C0""><font color=white>" & strClassName & "课程表</font></td></tr>"              '表的第一行表现为该课程表是关于哪一个班级
         ' Rows are periods and columns are days, the reverse of the array's index order.
         For intJ = 1 To intDayLectureNum
-            SubString = SubString & "<tr>"
+            strHtml = strHtml & "<tr>"
             For intI = 1 To intWorkDay
                 If TempTable(intI, intJ) = -1 Then
-                    SubString = SubString & "<td>" & "没课" & "</td>"
+                    strHtml = strHtml & "<td>" & "没课" & "</td>"
                 Else
-                    strTeacherName = strLectureName(intNewLecture(TempTable(intI, intJ), 2))
-                    If strTeacherName = "" Then
-                        strTeacherName = "没有安排"
+                    strCellText = strLectureName(intNewLecture(TempTable(intI, intJ), 2))
+                    If strCellText = "" Then
+                        strCellText = "没有安排"
                     End If
-                    SubString = SubString & "<td>" & strTeacherName & "</td>"
+                    strHtml = strHtml & "<td>" & strCellText & "</td>"
                 End If
             Next
-            SubString = SubString & "</tr>" & vbCrLf
+            strHtml = strHtml & "</tr>" & vbCrLf
         Next
-        SubString = SubString & "</table>"
+        strHtml = strHtml & "</table>"
         Directory.CreateDirectory(Application.StartupPath & "\已生成的课表")
         ' An existing file for this class is truncated, so each run replaces the previous table.
         If File.Exists(Application.StartupPath & "\已生成的课表\" & strClassName & ".html") = True Then
@@ -448,13 +445,13 @@ Public Class CreateTable
         End If
         ' Code page 936 is Simplified Chinese (GBK). The HTML declares no charset, so the viewer
         ' must assume the same encoding.
-        bytName = System.Text.Encoding.GetEncoding(936).GetBytes(SubString)
-        objStream.Write(bytName, 0, bytName.Length)
+        bytHtml = System.Text.Encoding.GetEncoding(936).GetBytes(strHtml)
+        objStream.Write(bytHtml, 0, bytHtml.Length)
         objStream.Close()
     End Sub
 
     Private Sub DealWithTeacherOccupy(ByVal TempTable(,) As Integer)          '将每一个教师的空余时间在数据库中排定
-        Dim intI, intJ, intK As Integer
+        Dim intI, intJ As Integer
         Dim strTemp As String
         Dim intTempLectureID As Integer
         For intJ = 1 To intDayLectureNum
@@ -475,7 +472,7 @@ Public Class CreateTable
     ''' Returns Nothing for values outside 1 to 7.
     ''' </summary>
     Private Function WeekDayReturn(ByVal intI As Integer) As String
-        Dim strTemp As Object
+        Dim strTemp As String
         Select Case intI
             Case 1
                 strTemp = "星期一"
@@ -492,11 +489,11 @@ Public Class CreateTable
             Case 7
                 strTemp = "星期七"
         End Select
-        Return CType(strTemp, String)
+        Return strTemp
     End Function
 
     Private Sub WriteMinorityReport(ByVal intI As Integer, ByVal intM As Integer, ByVal intN As Integer, ByVal intK As Integer)
-        Dim Temp As New ADODB.Recordset, TempString As String
+        Dim Temp As ADODB.Recordset, TempString As String
         If intI = 1 Then
             TempString = "上一个条件是通过分析教师状态来决定某一类型的老师的上课需求."
         Else
